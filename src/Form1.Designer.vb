@@ -1,0 +1,51 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents ФайлToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents СправкаToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ТИЦToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ДоОкончанияДоменаToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DMOZToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AlexaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ФайлToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ПроверитьВсюТаблицуToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ПарситьВИндексеЯндексаToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ОткрытьКлючиToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StatusLabel2 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents УдалитьСтолбецToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ВыходToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ВставитьСтолбецToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ВставитьСтрокуToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents УдалитьСтрокуToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents СобираемTOPТаблицуToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Проверить1СтрокуToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ДатаСегодняToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ЧистимЯчейкуToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ТИЦВсехКонкурентовToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents НастройкиToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ОткрытьЯндексXMLToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents СохранитьIPЯндексXMLToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents СохранитьПанельСайтовToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents СохранитьКлючиИTOPToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents СокранитьКлючКонкурентыToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents НастройкиToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton2 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ЧитатьСправкуToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class
