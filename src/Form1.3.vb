@@ -262,7 +262,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub WebControl1_CertificateError(sender As Object, e As CertificateErrorEventArgs)
+    Private Sub WebControl1_CertificateError(sender As Object, e As CertificateErrorEventArgs) Handles WebControl1.CertificateError
         e.Ignore = False
         e.Handled = EventHandling.Modal
     End Sub

@@ -77,13 +77,13 @@ Partial Public Class Form1
                         ' Column 1 picks the colour by sign: positive is green, negative is red,
                         ' zero is black. Any exception from reading or comparing the cell is
                         ' swallowed.
-                        Select Case .Item(1, i).Value
+                        Select Case .Item(1, i - 1).Value
                             Case Is > 0
-                                .Item(1, i).Style.ForeColor = Color.Green
+                                .Item(1, i - 1).Style.ForeColor = Color.Green
                             Case Is < 0
-                                .Item(1, i).Style.ForeColor = Color.Red
+                                .Item(1, i - 1).Style.ForeColor = Color.Red
                             Case Is = 0
-                                .Item(1, i).Style.ForeColor = Color.Black
+                                .Item(1, i - 1).Style.ForeColor = Color.Black
                         End Select
                     End With
                 Catch ex As Exception
@@ -535,6 +535,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub СохранитьIPToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles СохранитьIPToolStripMenuItem.Click
+        TabManager(TabControl1, TabPage4, True, 3)
         TabControl1.SelectTab(3)
 
         ' This is a process-wide setting for .NET HTTP calls. On .NET 4.5, TLS 1.1 and 1.2 are not
