@@ -75,6 +75,14 @@ Public Module Ui
                    End Function)
     End Function
 
+    ''' <summary>Writes the four encrypted settings files as the Tools window does.</summary>
+    Public Sub Settings(ByVal log As String, ByVal pas As String, ByVal key As String, ByVal name As String)
+        Rijndael.Encrypt(Path.Combine(ProgramFolder, "settings-log.ini"), log)
+        Rijndael.Encrypt(Path.Combine(ProgramFolder, "settings-pas.ini"), pas)
+        Rijndael.Encrypt(Path.Combine(ProgramFolder, "settings-key.ini"), key)
+        Rijndael.Encrypt(Path.Combine(ProgramFolder, "settings-name.ini"), name)
+    End Sub
+
     ''' <summary>Writes one sheet of rows into a workbook, making the workbook when it is missing.</summary>
     Public Sub Book(ByVal file As String, ByVal sheet As String, ByVal rows As Object()())
         Using wb = If(IO.File.Exists(file), New XLWorkbook(file), New XLWorkbook())
