@@ -25,7 +25,7 @@ if [ ! -f "$certs/server.p12" ] || ! openssl x509 -checkend 86400 -noout -in "$c
     mkdir -p "$certs"
     (
         cd "$certs"
-        openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/CN=Local web stand-in CA" \
+        openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/CN=Local web stand-in CA $(printf %s "$root" | cksum | cut -d" " -f1)" \
             -addext "basicConstraints=critical,CA:TRUE" -addext "keyUsage=critical,keyCertSign,cRLSign" \
             -keyout ca.key -out ca.pem
         openssl req -newkey rsa:2048 -nodes -subj "/CN=yandex.ru" -keyout server.key -out server.csr

@@ -177,12 +177,14 @@ Partial Public Class Form1
             ' they keep the same layout. Adding it twice on the same day throws a duplicate-name
             ' error, and the Catch then shows the failure text.
             dtt.Columns.Add(SDate, Type.GetType("System.String")).SetOrdinal(2)
+            DataGridView2.DataSource = Nothing : DataGridView2.DataSource = dtt
             ' The grid appends the generated column at the end, so it is moved to display position
             ' 2 by hand.
             DataGridView2.Columns(SDate).DisplayIndex = 2
             DataGridView2.Columns(2).Width = 65
 
             dtop.Columns.Add(SDate, Type.GetType("System.String")).SetOrdinal(2)
+            DataGridView4.DataSource = Nothing : DataGridView4.DataSource = dtop
             DataGridView4.Columns(SDate).DisplayIndex = 2
             DataGridView4.Columns(2).Width = 65
 
@@ -214,10 +216,14 @@ Partial Public Class Form1
             If result = System.Windows.Forms.DialogResult.No Then
                 Return
             Else
+                DataGridView2.DataSource = Nothing
                 dtt.Columns.RemoveAt(NomerStolb)
+                DataGridView2.DataSource = dtt
                 ' The same index is removed from dtop, which relies on both tables sharing one
                 ' column layout.
+                DataGridView4.DataSource = Nothing
                 dtop.Columns.RemoveAt(NomerStolb)
+                DataGridView4.DataSource = dtop
             End If
         Catch ex As Exception
             StatusLabel1.Text = "Ошибка удаления столбца"
