@@ -25,17 +25,6 @@ Public Class KeysTests
             {New DataGridViewCellMouseEventArgs(c, r, 0, 0, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))})
     End Sub
 
-    ''' <summary>Runs the checks on the form's thread and closes the form, even when one fails.</summary>
-    Private Sub Check(f As Form1, checks As Action)
-        Run(Sub()
-                Try
-                    checks()
-                Finally
-                    f.Close()
-                End Try
-            End Sub)
-    End Sub
-
     Private Function Col(g As DataGridView, c As Integer) As String()
         Return g.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) Convert.ToString(r.Cells(c).Value)).ToArray()
     End Function
@@ -152,9 +141,8 @@ Public Class KeysTests
             f.УдалитьСтолбецToolStripMenuItem.PerformClick()
             Assert.Equal({"02.12.26", "01.12.26"}, {g.Columns(2).HeaderText, g.Columns(3).HeaderText})
             Assert.Equal("02.12.26", f.DataGridView4.Columns(2).HeaderText)
-            Dim n = Dialogs.Count
             f.ДатаСегодняToolStripMenuItem.PerformClick()
-            Assert.Equal(n + 1, Dialogs.Count)
+            Assert.Contains(Today, Dialogs.Last())
         End Sub)
     End Sub
 

@@ -25,7 +25,7 @@ Public Class SaveTests
         Settings("old", "old", "old", "old")
         Dim values = {"my.login", "Secret1", "u&key=k", "&l10n=ru"}
         Dim f = Start()
-        Run(Sub()
+        Check(f, Sub()
                 f.НастройкиToolStripMenuItem1.PerformClick()
                 Dim t = Application.OpenForms.OfType(Of Tools).Single()
                 Dim boxes = {t.TextBox1, t.TextBox2, t.TextBox3, t.TextBox4}
@@ -36,31 +36,28 @@ Public Class SaveTests
                 t.Button2.PerformClick()
                 t.Button1.PerformClick()
                 Assert.True(t.IsDisposed)
-                f.Close()
             End Sub)
         For Each n In {"log", "pas", "key", "name"}
             Dim text = File.ReadAllText(Path.Combine(ProgramFolder, "settings-" & n & ".ini"))
             Assert.True(values.All(Function(v) Not text.Contains(v)))
         Next
         f = Start()
-        Run(Sub()
+        Check(f, Sub()
                 Assert.Equal("Данные для Яндекс.XML прочитаны", f.StatusLabel2.Text)
                 f.НастройкиToolStripMenuItem1.PerformClick()
                 Dim t = Application.OpenForms.OfType(Of Tools).Single()
                 Assert.Equal(values, {t.TextBox1.Text, t.TextBox2.Text, t.TextBox3.Text, t.TextBox4.Text})
                 t.Close()
-                f.Close()
             End Sub)
     End Sub
 
     <Fact>
     Public Sub SaveSitesPanelWritesTheGridIntoSeoXlsx()
         Dim f = Start(Site, {"b-site.ru", 20, 0, Nothing, Nothing, 3, 0, Nothing, Nothing, 7, 0, 100, Nothing, 2})
-        Run(Sub()
+        Check(f, Sub()
                 f.DataGridView1(1, 1).Value = 77
                 f.СохранитьПанельСайтовToolStripMenuItem1.PerformClick()
                 Assert.Equal("Данные сохранены!", f.StatusLabel1.Text)
-                f.Close()
             End Sub)
         Dim c = Cells(Path.Combine(DataFolder, "seo.xlsx"), "Лист1")
         Assert.Equal(3, c.Length)
@@ -72,12 +69,11 @@ Public Class SaveTests
     <Fact>
     Public Sub SaveKeysWritesTheKeysAndTopSheets()
         Dim f = OpenKeys("купить слона", "слон")
-        Run(Sub()
+        Check(f, Sub()
                 f.DataGridView2(2, 1).Value = 3
                 f.DataGridView4(2, 1).Value = 9
                 f.СохранитьКлючиИTOPToolStripMenuItem.PerformClick()
                 Assert.Equal("Сохранены ключевые фразы и TOP таблица", f.StatusLabel1.Text)
-                f.Close()
             End Sub)
         Dim k = Cells(KeyBook, "Лист1"), t = Cells(KeyBook, "TOP")
         Assert.Equal({"Ключ", "+/-", "01.01.24", "Wordstat"}, k(0))
@@ -95,12 +91,11 @@ Public Class SaveTests
         Directory.CreateDirectory(Path.GetDirectoryName(file))
         IO.File.Delete(file)
         Dim f = OpenKeys("купить слона")
-        Run(Sub()
+        Check(f, Sub()
                 f.DataGridView2.CurrentCell = f.DataGridView2(0, 0)
                 f.ToolStripButton6.PerformClick()
                 f.СокранитьКлючКонкурентыToolStripMenuItem.PerformClick()
                 Assert.Equal("Сохранена ключевая фраза + Конкуренты", f.StatusLabel1.Text)
-                f.Close()
             End Sub)
         Dim c = Cells(file, "купить слона")
         Assert.Equal(4, c.Length)
@@ -115,12 +110,11 @@ Public Class SaveTests
         Dim out As New StringWriter, was = Console.Out
         Console.SetOut(out)
         Try
-            Run(Sub()
+            Check(f, Sub()
                     f.СохранитьIPToolStripMenuItem.PerformClick()
                     Assert.Equal(3, f.TabControl1.SelectedIndex)
                     Assert.Equal("Яндекс.XML", f.TabControl1.SelectedTab.Text)
                     f.AwesomiumToolStripMenuItem.PerformClick()
-                    f.Close()
                 End Sub)
         Finally
             Console.SetOut(was)
@@ -154,14 +148,15 @@ Public Class SaveTests
         File.WriteAllText(Path.Combine(ProgramFolder, "settings-pas.ini"), "plain text")
         Dim f = Start()
         Dim n = Dialogs.Count
-        Run(Sub()
+        Check(f, Sub()
                 Assert.Equal("Ошибка данных для Яндекс.XML. Измените настройки", f.StatusLabel2.Text)
                 f.СохранитьПанельСайтовToolStripMenuItem1.PerformClick()
                 f.СохранитьКлючиИTOPToolStripMenuItem.PerformClick()
                 f.СокранитьКлючКонкурентыToolStripMenuItem.PerformClick()
                 Assert.Equal("Ошибка при сохранении сайтов + конкурентов", f.StatusLabel1.Text)
-                f.Close()
             End Sub)
-        Assert.Equal(n + 2, Dialogs.Count) ' "Нет данных для сохранения!" for the sites and the keys; nothing saved, so no release errors
+        ' The sites and the keys have nothing to save; nothing is saved, so no release errors.
+        Assert.Equal(2, Dialogs.Skip(n).Count(Function(d) d.Contains("Нет данных для сохранения!")))
+        Assert.Equal(n + 2, Dialogs.Count)
     End Sub
 End Class

@@ -9,17 +9,6 @@ Public Class SitesTests
                      {"c-site.ru", 100, Nothing, Nothing, "да", 1, Nothing, Nothing, Nothing, "10 000", Nothing, Nothing, Nothing, 213})
     End Function
 
-    ''' <summary>Runs the checks on the form's thread and closes the form, failed or not.</summary>
-    Private Shared Sub Check(f As Form1, work As Action)
-        Run(Sub()
-                Try
-                    work()
-                Finally
-                    f.Close()
-                End Try
-            End Sub)
-    End Sub
-
     Private Shared Function Cell(f As Form1, c As Integer, r As Integer) As String
         Return Convert.ToString(f.DataGridView1(c, r).Value)
     End Function

@@ -6,7 +6,7 @@ Public Class StartTests
         Next
         Dim f = Start({"a.ru", 10, 4, Nothing, Nothing, Nothing, 3, Nothing, Nothing, Nothing, 5, Nothing, Nothing, 213},
                       {"b.ru", Nothing, -2, Nothing, Nothing, 7, Nothing, Nothing, Nothing, 100, -5, 30, Nothing, 2})
-        Run(Sub()
+        Check(f, Sub()
                 Assert.Equal(2, f.DataGridView1.RowCount)
                 Assert.Equal("Строк = 2", f.StatusLabel1.Text)
                 Assert.Equal("2", f.DataGridView1.Rows(1).HeaderCell.Value)
@@ -18,7 +18,6 @@ Public Class StartTests
                 Assert.Equal(Color.Red, f.DataGridView1(10, 0).Style.ForeColor)
                 Assert.Contains("213" & vbTab & "Москва", f.ListBox2.Items.Cast(Of String))
                 Assert.Equal("Ошибка данных для Яндекс.XML. Измените настройки", f.StatusLabel2.Text)
-                f.Close()
             End Sub)
     End Sub
 End Class

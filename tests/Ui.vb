@@ -30,6 +30,8 @@ Public Module Ui
         t.Start()
         ready.WaitOne()
         host = made
+        ' Forms left open by a failed test would keep the loop, and the run, from ending.
+        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() host.Invoke(New MethodInvoker(AddressOf Application.ExitThread))
     End Sub
 
     Public Sub Run(ByVal work As Action)
@@ -40,6 +42,17 @@ Public Module Ui
         Return host.Invoke(work)
     End Function
 
+    ''' <summary>Runs the checks on the form's thread and closes the form, even when one fails.</summary>
+    Public Sub Check(ByVal f As Form, ByVal checks As Action)
+        Run(Sub()
+                Try
+                    checks()
+                Finally
+                    f.Close()
+                End Try
+            End Sub)
+    End Sub
+
     ''' <summary>Queues the answer to the next dialog: a DialogResult, or the text for an InputBox.</summary>
     Public Sub Answer(ByVal reply As Object)
         SyncLock answers
@@ -49,7 +62,9 @@ Public Module Ui
 
     Private Sub AnswerDialogs(sender As Object, e As EventArgs)
         For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
-            Dialogs.Add(String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+            ' Mono's message box draws its text itself and keeps it in this field.
+            Dim message = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Dialogs.Add(String.Join(" ", {f.Text, message?.GetValue(f)}.Concat(f.Controls.Cast(Of Control).Select(Function(c) c.Text))))
             Dim reply As Object = DialogResult.OK
             SyncLock answers
                 If answers.Count > 0 Then reply = answers.Dequeue()
