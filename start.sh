@@ -19,13 +19,14 @@ if stale stubs/web/bin/webstub.exe stubs/web; then
     build stubs/web/web.vbproj
 fi
 
-# 2. The local CA and the certificate for yandex.ru (made again when absent or expiring), handed to Mono.
+# 2. The local CA (a name of its own: Mono's store files CAs by subject) and the certificate for
+# yandex.ru, made again when absent or expiring, handed to Mono.
 certs=$root/.certs
 if [ ! -f "$certs/server.p12" ] || ! openssl x509 -checkend 86400 -noout -in "$certs/server.pem" >/dev/null 2>&1; then
     mkdir -p "$certs"
     (
         cd "$certs"
-        openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/CN=Local web stand-in CA $(printf %s "$root" | cksum | cut -d" " -f1)" \
+        openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/CN=Local web stand-in CA $(date +%s%N)" \
             -addext "basicConstraints=critical,CA:TRUE" -addext "keyUsage=critical,keyCertSign,cRLSign" \
             -keyout ca.key -out ca.pem
         openssl req -newkey rsa:2048 -nodes -subj "/CN=yandex.ru" -keyout server.key -out server.csr
