@@ -12,7 +12,7 @@ root=$PWD
 stale() { [ ! -f "$1" ] || [ -n "$(find "${@:2}" -type f \( -name '*.vb' -o -name '*.vbproj' -o -name '*.resx' \) \
     -not -path '*/bin/*' -not -path '*/obj/*' -newer "$1" -print -quit 2>/dev/null)" ]; }
 build() { out=$(dotnet build "$1" -nologo -v q 2>&1) || { echo "$out" >&2; exit 1; }; }
-if stale monitor-sait/program/XMLYandex.exe src stubs/Excel stubs/OleDb stubs/Awesomium; then
+if stale monitor-sait/program/XMLYandex.exe src stubs/Excel stubs/OleDb stubs/Marshal stubs/Awesomium; then
     build src/XMLYandex.vbproj
 fi
 if stale stubs/web/bin/webstub.exe stubs/web; then

@@ -163,6 +163,16 @@ Partial Public Class Form1
     End Sub
 
 
+    ' A new binding makes new columns: column 0 read-only again and the widths as ОткрытьКлючи
+    ' sets them.
+    Private Sub KeyColumns(ByVal grid As DataGridView)
+        grid.Columns(0).ReadOnly = True
+        grid.Columns(0).Width = 200
+        For i As Integer = 1 To grid.ColumnCount - 1
+            grid.Columns(i).Width = 65
+        Next
+    End Sub
+
     Private Sub ВставитьСтолбецToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ВставитьСтолбецToolStripMenuItem.Click
         Try
             Dim data As String = DateString
@@ -177,14 +187,14 @@ Partial Public Class Form1
             ' they keep the same layout. Adding it twice on the same day throws a duplicate-name
             ' error, and the Catch then shows the failure text.
             dtt.Columns.Add(SDate, Type.GetType("System.String")).SetOrdinal(2)
-            DataGridView2.DataSource = Nothing : DataGridView2.DataSource = dtt
+            DataGridView2.DataSource = Nothing : DataGridView2.DataSource = dtt : KeyColumns(DataGridView2)
             ' The grid appends the generated column at the end, so it is moved to display position
             ' 2 by hand.
             DataGridView2.Columns(SDate).DisplayIndex = 2
             DataGridView2.Columns(2).Width = 65
 
             dtop.Columns.Add(SDate, Type.GetType("System.String")).SetOrdinal(2)
-            DataGridView4.DataSource = Nothing : DataGridView4.DataSource = dtop
+            DataGridView4.DataSource = Nothing : DataGridView4.DataSource = dtop : KeyColumns(DataGridView4)
             DataGridView4.Columns(SDate).DisplayIndex = 2
             DataGridView4.Columns(2).Width = 65
 
@@ -219,11 +229,13 @@ Partial Public Class Form1
                 DataGridView2.DataSource = Nothing
                 dtt.Columns.RemoveAt(NomerStolb)
                 DataGridView2.DataSource = dtt
+                KeyColumns(DataGridView2)
                 ' The same index is removed from dtop, which relies on both tables sharing one
                 ' column layout.
                 DataGridView4.DataSource = Nothing
                 dtop.Columns.RemoveAt(NomerStolb)
                 DataGridView4.DataSource = dtop
+                KeyColumns(DataGridView4)
             End If
         Catch ex As Exception
             StatusLabel1.Text = "Ошибка удаления столбца"
@@ -253,6 +265,7 @@ Partial Public Class Form1
                 Exit Sub
             End If
             RowDataGrid = DataGridView2.CurrentRow.Index
+            DataGridView2.CurrentCell = Nothing
             ' The grid row index is used as the DataTable position, so grid order must match dtt
             ' row order.
             dtt.Rows.InsertAt(dtt.NewRow(), RowDataGrid)
@@ -285,6 +298,7 @@ Partial Public Class Form1
                 Return
             Else
                 RowDataGrid = DataGridView2.CurrentRow.Index
+                DataGridView2.CurrentCell = Nothing
                 ' The grid index is used directly as the dtt row position.
                 dtt.Rows.RemoveAt(RowDataGrid)
 
@@ -383,6 +397,9 @@ Partial Public Class Form1
         Dim stolb As Integer
         RowDataGrid = DataGridView2.CurrentRow.Index
         stolb = DataGridView2.CurrentCell.ColumnIndex
+        ' Editing ends before dtt changes: Mono's grid writes the edited text back, into whatever
+        ' row then stands at its index, when the current cell moves.
+        DataGridView2.CurrentCell = Nothing
         ' DBNull is written rather than an empty string, so the cell holds no value at all.
         dtt.Rows(RowDataGrid)(stolb) = System.DBNull.Value
 
@@ -485,7 +502,7 @@ Partial Public Class Form1
     Private Sub НастройкиToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles НастройкиToolStripMenuItem1.Click
         Tools.Show()
 
-        ' If one of these three files fails to decrypt, the rest of the block is skipped and the
+        ' If one of these four files fails to decrypt, the rest of the block is skipped and the
         ' status text asks for new settings.
         Try
             ' User Settings
@@ -495,14 +512,12 @@ Partial Public Class Form1
             Tools.TextBox2.Text = xmlpas
             xmlkey = Rijndael.Decrypt(My.Application.Info.DirectoryPath + "\settings-key.ini").Trim
             Tools.TextBox3.Text = xmlkey
+            xmlname = Rijndael.Decrypt(My.Application.Info.DirectoryPath + "\settings-name.ini").Trim
+            Tools.TextBox4.Text = xmlname
+            StatusLabel2.Text = "Данные для Яндекс.XML прочитаны"
         Catch ex As Exception
             StatusLabel2.Text = "Ошибка данных для Яндекс.XML. Измените настройки"
         End Try
-
-        ' This read is outside the Try, so a failure here is not caught by this handler.
-        xmlname = Rijndael.Decrypt(My.Application.Info.DirectoryPath + "\settings-name.ini").Trim
-        Tools.TextBox4.Text = xmlname
-        StatusLabel2.Text = "Данные для Яндекс.XML прочитаны"
 
     End Sub
 

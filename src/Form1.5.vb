@@ -92,12 +92,12 @@ Partial Public Class Form1
         ' difference below.
         If namedataweb <> DataGridView2.Columns(2).HeaderText Then
             dtt.Columns.Add(namedataweb, Type.GetType("System.String")).SetOrdinal(2)
-            DataGridView2.DataSource = Nothing : DataGridView2.DataSource = dtt
+            DataGridView2.DataSource = Nothing : DataGridView2.DataSource = dtt : KeyColumns(DataGridView2)
             DataGridView2.Columns(namedataweb).DisplayIndex = 2
             DataGridView2.Columns(2).Width = 65
             '*** второй экселевский файл
             dtop.Columns.Add(namedataweb, Type.GetType("System.String")).SetOrdinal(2)
-            DataGridView4.DataSource = Nothing : DataGridView4.DataSource = dtop
+            DataGridView4.DataSource = Nothing : DataGridView4.DataSource = dtop : KeyColumns(DataGridView4)
             DataGridView4.Columns(namedataweb).DisplayIndex = 2
             DataGridView4.Columns(2).Width = 65
         End If

@@ -69,6 +69,7 @@ Public Class KeysTests
             Assert.Equal(Color.Green, f.DataGridView2(1, 0).Style.ForeColor)
             Assert.Equal(Color.Red, f.DataGridView2(1, 1).Style.ForeColor)
             Assert.Equal({"3", "3", "0"}, Col(f.DataGridView4, 2))
+            Assert.True(f.DataGridView2.Columns(0).ReadOnly And f.DataGridView4.Columns(0).ReadOnly)
         End Sub)
     End Sub
 
@@ -116,23 +117,32 @@ Public Class KeysTests
         End Sub)
     End Sub
 
-    ''' <summary>Job 16: insert and delete a key, clear a cell, insert and delete today's column, the date.</summary>
+    ''' <summary>Job 16: clear a cell, delete and insert a key, insert and delete today's column, the date.
+    ''' Each row edit starts with its cell being edited and ends on another row, as clicks do.</summary>
     <Fact>
     Public Sub EditKeysTable()
-        Dim f = Open(Head, {"купить", 1, 2, 3, 4}, {"слоны", 5, 6, 7, 8})
+        Dim f = Open(Head, {"купить", 1, 2, 3, 4}, {"слоны", 5, 6, 7, 8}, {"кактусы", Nothing, Nothing, 9, 1})
         Check(f, Sub()
             Dim g = f.DataGridView2
-            g.CurrentCell = g(0, 1)
-            Answer("Новый КЛЮЧ")
-            f.ВставитьСтрокуToolStripMenuItem.PerformClick()
-            Assert.Equal({"купить", "новый ключ", "слоны"}, Col(g, 0))
-            g.CurrentCell = g(0, 0)
+            Dim Edit = Sub(c As Integer, r As Integer)
+                           g.CurrentCell = g(c, r)
+                           g.BeginEdit(True)
+                       End Sub
+            Dim Rows = Function() dtt.Rows.Cast(Of DataRow).Select(Function(x) String.Join("|", x.ItemArray)).ToArray()
+            Edit(2, 0)
+            f.ЧистимЯчейкуToolStripMenuItem.PerformClick()
+            g.CurrentCell = g(2, 1)
+            Assert.Equal({"купить|1||3|4", "слоны|5|6|7|8", "кактусы|||9|1"}, Rows())
+            Edit(2, 1)
             Answer(DialogResult.Yes)
             f.УдалитьСтрокуToolStripMenuItem.PerformClick()
-            Assert.Equal({"новый ключ", "слоны"}, Col(g, 0))
-            g.CurrentCell = g(1, 1)
-            f.ЧистимЯчейкуToolStripMenuItem.PerformClick()
-            Assert.Equal({"", ""}, Col(g, 1))
+            g.CurrentCell = g(3, 0)
+            Assert.Equal({"купить|1||3|4", "кактусы|||9|1"}, Rows())
+            Edit(3, 1)
+            Answer("Новый КЛЮЧ")
+            f.ВставитьСтрокуToolStripMenuItem.PerformClick()
+            g.CurrentCell = g(3, 0)
+            Assert.Equal({"купить|1||3|4", "новый ключ||||", "кактусы|||9|1"}, Rows())
             f.ВставитьСтолбецToolStripMenuItem.PerformClick()
             Assert.Equal({Today, "02.12.26"}, {g.Columns(2).HeaderText, g.Columns(3).HeaderText})
             Assert.Equal(Today, f.DataGridView4.Columns(2).HeaderText)

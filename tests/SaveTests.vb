@@ -22,14 +22,17 @@ Public Class SaveTests
 
     <Fact>
     Public Sub SettingsAreSavedEncryptedAndReadAtNextStart()
-        Settings("old", "old", "old", "old")
+        For Each ini In Directory.GetFiles(ProgramFolder, "settings-*.ini")
+            File.Delete(ini)
+        Next
         Dim values = {"my.login", "Secret1", "u&key=k", "&l10n=ru"}
         Dim f = Start()
         Check(f, Sub()
                 f.НастройкиToolStripMenuItem1.PerformClick()
                 Dim t = Application.OpenForms.OfType(Of Tools).Single()
                 Dim boxes = {t.TextBox1, t.TextBox2, t.TextBox3, t.TextBox4}
-                Assert.All(boxes, Sub(b) Assert.Equal("old", b.Text))
+                Assert.All(boxes, Sub(b) Assert.Equal("", b.Text))
+                Assert.Equal("Ошибка данных для Яндекс.XML. Измените настройки", f.StatusLabel2.Text)
                 For i = 0 To 3
                     boxes(i).Text = values(i)
                 Next
@@ -64,6 +67,7 @@ Public Class SaveTests
         Assert.Equal("Регион", c(0)(13))
         Assert.Equal({"a-site.ru", "50", "0", "213"}, {c(1)(0), c(1)(1), c(1)(7), c(1)(13)})
         Assert.Equal({"b-site.ru", "77", "0", "2"}, {c(2)(0), c(2)(1), c(2)(7), c(2)(13)})
+        Assert.DoesNotContain(Dialogs, Function(d) d.Contains("releasing object"))
     End Sub
 
     <Fact>
@@ -82,6 +86,7 @@ Public Class SaveTests
         Assert.Equal(4, t.Length)
         Assert.Equal({"TOP 50", "", "9"}, t(2))
         Assert.Equal({"50+", "", "0"}, t(3))
+        Assert.DoesNotContain(Dialogs, Function(d) d.Contains("releasing object"))
     End Sub
 
     <Fact>
@@ -101,6 +106,7 @@ Public Class SaveTests
         Assert.Equal(4, c.Length)
         Assert.Equal({"http://c-site.ru/", "Купить слона дёшево", "19"}, c(1).Take(3))
         Assert.Equal({"http://www.b-site.ru/", "Слоны", "5"}, c(3).Take(3))
+        Assert.DoesNotContain(Dialogs, Function(d) d.Contains("releasing object"))
     End Sub
 
     <Fact>
