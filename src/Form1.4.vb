@@ -252,6 +252,17 @@ Partial Public Class Form1
 
     End Sub
 
+    ' Mono's grid parses the empty text of an edited number cell with the column's converter, where .NET
+    ' stores DBNull, and the current cell can't be left; a click ends such an edit with DBNull first.
+    Private Sub DataGrid_MouseDown(sender As Object, e As MouseEventArgs) Handles DataGridView1.MouseDown, DataGridView2.MouseDown, DataGridView4.MouseDown
+        Dim grid As DataGridView = sender
+        If grid.IsCurrentCellInEditMode AndAlso grid.EditingControl.Text = "" Then
+            Dim cell As DataGridViewCell = grid.CurrentCell
+            grid.CancelEdit()
+            cell.Value = DBNull.Value
+        End If
+    End Sub
+
     Private Sub ВставитьСтрокуToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ВставитьСтрокуToolStripMenuItem.Click
         Try
             Dim rnew As DataRow

@@ -143,6 +143,20 @@ Public Class KeysTests
             f.ВставитьСтрокуToolStripMenuItem.PerformClick()
             g.CurrentCell = g(3, 0)
             Assert.Equal({"купить|1||3|4", "новый ключ||||", "кактусы|||9|1"}, Rows())
+            ' A press on another key ends the edit of an empty number cell (left empty) or of a typed number (kept).
+            Dim Press = Sub(c As Integer, r As Integer)
+                            Dim b = g.GetCellDisplayRectangle(c, r, False)
+                            GetType(DataGridView).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g,
+                                {New MouseEventArgs(MouseButtons.Left, 1, b.X + 5, b.Y + 5, 0)})
+                        End Sub
+            Edit(2, 0)
+            Press(0, 2)
+            Assert.Equal(2, g.CurrentCell.RowIndex)
+            Edit(2, 1)
+            g.EditingControl.Text = "7"
+            Press(0, 0)
+            Assert.Equal(0, g.CurrentCell.RowIndex)
+            Assert.Equal({"купить|1||3|4", "новый ключ||7||", "кактусы|||9|1"}, Rows())
             f.ВставитьСтолбецToolStripMenuItem.PerformClick()
             Assert.Equal({Today, "02.12.26"}, {g.Columns(2).HeaderText, g.Columns(3).HeaderText})
             Assert.Equal(Today, f.DataGridView4.Columns(2).HeaderText)
