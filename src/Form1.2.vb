@@ -27,10 +27,11 @@ Partial Public Class Form1
                 Conn.Open()
             Catch ex1 As Exception
                 MsgBox("Не знаю такой версии Excel")
+                ' Neither provider opened the workbook: the sites table stays empty.
+                Exit Sub
             End Try
         End Try
 
-        ' If both opens failed, Conn is still Nothing when this line runs.
         Dim myCommand As OleDbCommand = Conn.CreateCommand()
 
         ' Rows always come from the sheet Лист1, and the first row is taken as column names

@@ -179,14 +179,14 @@ Partial Public Class Form1
         MessageBox.Show("Данные сохранены в файл: " & iPath)
     End Sub
     Private Sub TextBox5_TextChanged(sender As Object, e As EventArgs) Handles TextBox5.TextChanged
-        ' Case-insensitive substring match through Like. Any *, ?, # or [ typed into TextBox5 acts
-        ' as a pattern character, not as literal text.
+        ' Case-insensitive substring match through Like. Any *, ? or # typed into TextBox5 acts as a
+        ' pattern character; a [ is taken as itself.
         Dim items = ListBox2.Items
         ' Every item gets the same sort key, so matches stay in ListBox2 order.
         Dim l = items _
             .Cast(Of Object) _
             .Select(Function(It) CStr(It)) _
-            .Where(Function(It) It.ToLower Like "*" & TextBox5.Text.ToLower & "*") _
+            .Where(Function(It) It.ToLower Like "*" & TextBox5.Text.ToLower.Replace("[", "[[]") & "*") _
             .OrderBy(Function(It) items)
 
         ListBox3.Items.Clear()

@@ -44,6 +44,8 @@ Partial Public Class Form1
         'Загружаем таблицу ключей
         With DataGridView2
             .DataSource = LoadDataKey(Path.GetFullPath(My.Application.Info.DirectoryPath + "\..") + "\" + namedomen + ".xlsx", iShtName2)
+            ' The workbook could not be opened (LoadDataKey has said so): there are no keys to show.
+            If .DataSource Is Nothing Then Exit Sub
             .AutoGenerateColumns = True                                       ' создавать столбцы автоматически 
             .BorderStyle = BorderStyle.Fixed3D
             ' EditOnEnter starts editing as soon as a cell gets focus.
@@ -128,9 +130,9 @@ Partial Public Class Form1
         Next
 
         Try
-            For j As Integer = 2 To DataGridView2.Rows.Count
+            For j As Integer = 2 To DataGridView2.ColumnCount - 1
                 ' Headers are shown with "." in place of "#". Both grids are handled in one pass,
-                ' and an index past the end just ends the loop through the Catch.
+                ' and an index past the end of the TOP grid just ends the loop through the Catch.
                 DataGridView2.Columns(j).HeaderText = Replace(DataGridView2.Columns(j).HeaderText, "#", ".")
                 DataGridView4.Columns(j).HeaderText = Replace(DataGridView4.Columns(j).HeaderText, "#", ".")
             Next
@@ -277,10 +279,10 @@ Partial Public Class Form1
             End If
             RowDataGrid = DataGridView2.CurrentRow.Index
             DataGridView2.CurrentCell = Nothing
-            ' The grid row index is used as the DataTable position, so grid order must match dtt
-            ' row order.
-            dtt.Rows.InsertAt(dtt.NewRow(), RowDataGrid)
-            DataGridView2(0, RowDataGrid).Value = namekey
+            ' The new row goes in at the grid row's index in dtt, and the key is written into that
+            ' row itself, which a sorted grid may show elsewhere.
+            dtt.Rows.InsertAt(rnew, RowDataGrid)
+            rnew(0) = namekey
 
             If DataGridView2.RowCount > 0 Then
                 Dim i As Integer
@@ -310,8 +312,9 @@ Partial Public Class Form1
             Else
                 RowDataGrid = DataGridView2.CurrentRow.Index
                 DataGridView2.CurrentCell = Nothing
-                ' The grid index is used directly as the dtt row position.
-                dtt.Rows.RemoveAt(RowDataGrid)
+                ' The grid shows dtt's default view, so the row at the grid index in that view is
+                ' removed, also when the grid is sorted.
+                dtt.Rows.Remove(dtt.DefaultView(RowDataGrid).Row)
 
                 If DataGridView2.RowCount > 0 Then
                     Dim i As Integer
@@ -369,22 +372,22 @@ Partial Public Class Form1
 
         For StrokaAll = 0 To DataGridView1.RowCount - 1
             TIS_Click()
-            ' The grid row index is used as the dt row index, so grid and table order must match.
-            dt.Rows(StrokaAll)(12) = Now.Date
+            ' The grid shows dt's default view, so its row at the grid index is the checked site.
+            dt.DefaultView(StrokaAll).Row(12) = Now.Date
         Next
     End Sub
 
     Private Sub DMOZToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DMOZToolStripMenuItem.Click
         For StrokaAll = 0 To DataGridView1.RowCount - 1
             DMOZ_Click()
-            dt.Rows(StrokaAll)(12) = Now.Date
+            dt.DefaultView(StrokaAll).Row(12) = Now.Date
         Next
     End Sub
 
     Private Sub ПарситьВИндексеЯндексаToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ПарситьВИндексеЯндексаToolStripMenuItem.Click
         For StrokaAll = 0 To DataGridView1.RowCount - 1
             IndexYandex_Click()
-            dt.Rows(StrokaAll)(12) = Now.Date
+            dt.DefaultView(StrokaAll).Row(12) = Now.Date
         Next
     End Sub
 
@@ -412,7 +415,7 @@ Partial Public Class Form1
         ' row then stands at its index, when the current cell moves.
         DataGridView2.CurrentCell = Nothing
         ' DBNull is written rather than an empty string, so the cell holds no value at all.
-        dtt.Rows(RowDataGrid)(stolb) = System.DBNull.Value
+        dtt.DefaultView(RowDataGrid).Row(stolb) = System.DBNull.Value
 
     End Sub
 

@@ -30,9 +30,11 @@ Partial Public Class Form1
 
             ms = New MemoryStream(wclient.DownloadData(q))
 
-            ' Column 14 must be the image column just added. This holds only when the grid had
-            ' exactly 14 columns before the click, and each click appends another column.
-            DataGridView1(14, ff).Value = New Bitmap(ms)
+            ' The images go into the image column just added. Each is a copy, which needs no stream
+            ' behind it once ms is disposed.
+            Using img As New Bitmap(ms)
+                DataGridView1(cont.Index, ff).Value = New Bitmap(img)
+            End Using
             wclient.Dispose()
             ms.Dispose()
 
@@ -162,13 +164,13 @@ Partial Public Class Form1
 
         For kk As Integer = 0 To DataGridView2.RowCount - 1
             Try
-                ' The buckets are: under 11 is the top ten, 11 to 49 is the second bucket, and
+                ' The buckets are: under 11 is the top ten, 11 to 50 is the second bucket, and
                 ' over 50 is the third.
                 If DataGridView2(2, kk).Value > 0 Then
                     Select Case DataGridView2(2, kk).Value
                         Case Is < 11
                             line0 = line0 + 1
-                        Case Is < 50
+                        Case Is < 51
                             line1 = line1 + 1
                         Case Is > 50
                             line2 = line2 + 1
@@ -272,7 +274,7 @@ Partial Public Class Form1
 
     Private Sub AwesomiumToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AwesomiumToolStripMenuItem.Click
         WebControl1.Focus()
-        WebControl1.ExecuteJavascriptWithResult("document.querySelector('.settings__main-ip > a')[1].click()")
+        WebControl1.ExecuteJavascriptWithResult("document.querySelectorAll('.settings__main-ip > a')[1].click()")
     End Sub
 
     Sub Alexa_Click()
@@ -322,7 +324,7 @@ Partial Public Class Form1
         DataGridView1.CurrentCell = DataGridView1.Rows(StrokaAll).Cells(0)
         ' The query matches both the www and bare forms of the domain, with and without a trailing
         ' path.
-        linkindex = "https://yandex.ru/search/xml?user=" & xmlkey & "&query=url%3Awww" + ss + "%2F*+%7C+url%3A" + ss + "%2F*+%7C+url%3A" + ss + "+%7C+url%3Awww." + ss + "&l10n=ru&sortby=tm.order%3Dascending&filter=strict&groupby=attr%3D%22%22.mode%3Dflat.groups-on-page%3D10.docs-in-group%3D1"
+        linkindex = "https://yandex.ru/search/xml?user=" & xmlkey & "&query=url%3Awww." + ss + "%2F*+%7C+url%3A" + ss + "%2F*+%7C+url%3A" + ss + "+%7C+url%3Awww." + ss + "&l10n=ru&sortby=tm.order%3Dascending&filter=strict&groupby=attr%3D%22%22.mode%3Dflat.groups-on-page%3D10.docs-in-group%3D1"
 
         ' Only "found" elements whose first attribute is "phrase" are kept. If there are none,
         ' result(0) throws below, and the cell stays unchanged.
@@ -332,7 +334,7 @@ Partial Public Class Form1
             ' The old count is read before the cell is overwritten.
             Select Case DataGridView1(5, StrokaAll).Value
                 Case Is >= 0
-                    rr = dt.Rows.Item(StrokaAll).Item(5)
+                    rr = dt.DefaultView(StrokaAll).Row.Item(5)
                     DataGridView1(5, StrokaAll).Value = result(0)
                 Case Else
                     DataGridView1(5, StrokaAll).Value = 0
@@ -377,28 +379,29 @@ Partial Public Class Form1
         Try
             urltis = "http://bar-navig.yandex.ru/u?ver=2&url=http://" + DataGridView1(0, StrokaAll).Value + "&show=1"
         Catch
-            MsgBox(StatusLabel2.Text = "Ошибка проверки ТИЦ в строке: " & StrokaAll + 1)
+            StatusLabel2.Text = "Ошибка проверки ТИЦ в строке: " & StrokaAll + 1
+            MsgBox(StatusLabel2.Text)
         End Try
         barkod = RemoveHtmlComments(DownloadPageContent(urltis, Nothing))
         Dim rrr As Integer
         Try
             ' The previous value is taken from the table. An empty value makes the grid show 0 and
             ' leaves rrr at 0.
-            Select Case dt.Rows.Item(StrokaAll).Item(1)
+            Select Case dt.DefaultView(StrokaAll).Row.Item(1)
                 Case Is >= 0
-                    rrr = dt.Rows.Item(StrokaAll).Item(1)
+                    rrr = dt.DefaultView(StrokaAll).Row.Item(1)
                 Case Is = DBNull.Value
                     DataGridView1(1, StrokaAll).Value = 0
-                    rrr = dt.Rows.Item(StrokaAll).Item(1)
+                    rrr = dt.DefaultView(StrokaAll).Row.Item(1)
             End Select
         Catch ex As Exception
         End Try
 
         Dim tis As Integer
         tis = tiss(barkod)
-        dt.Rows.Item(StrokaAll).Item(1) = tis
+        dt.DefaultView(StrokaAll).Row.Item(1) = tis
         ' This is the change since the last run. A zero change is blanked after colouring.
-        dt.Rows.Item(StrokaAll).Item(2) = tis - rrr
+        dt.DefaultView(StrokaAll).Row.Item(2) = tis - rrr
         Select Case DataGridView1(2, StrokaAll).Value
             Case Is < 0
                 DataGridView1(2, StrokaAll).Style.ForeColor = Color.Red
@@ -406,7 +409,7 @@ Partial Public Class Form1
                 DataGridView1(2, StrokaAll).Style.ForeColor = Color.Green
             Case Is = 0
                 DataGridView1(2, StrokaAll).Style.ForeColor = Color.Black
-                dt.Rows.Item(StrokaAll).Item(2) = DBNull.Value
+                dt.DefaultView(StrokaAll).Row.Item(2) = DBNull.Value
         End Select
 
         ' Any one of these three markers in the reply marks the site as listed in the catalogue.

@@ -24,8 +24,10 @@ Partial Public Class Form1
         Try
             WebBrowser1.Document.GetElementById("login").SetAttribute("value", xmllog)
             WebBrowser1.Document.GetElementById("passwd").SetAttribute("value", xmlpas)
-            ' Submits the first form on the page. If either field is missing, the exception is
-            ' swallowed and the timer still starts.
+            ' Submits the first form on the page. The flag is cleared first, so only the page that
+            ' loads after the submit sets it. If either field is missing, the exception is swallowed,
+            ' the flag stays set by this page and the timer still starts.
+            documentCompleted = False
             WebBrowser1.Document.Forms(0).InvokeMember("submit")
         Catch ex As Exception
             ' действия не требуются 
@@ -57,8 +59,8 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
-        ' The flag may already be set by the settings page load before the submit, so the loop
-        ' below waits out any page still loading.
+        ' The flag is set by the page that loads after the submit; the loop below waits out any
+        ' page still loading.
         If documentCompleted = True Then
             While WebBrowser1.ReadyState <> WebBrowserReadyState.Complete
                 System.Windows.Forms.Application.DoEvents()

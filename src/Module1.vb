@@ -85,8 +85,12 @@ Module Module1
                 End If
             End If
         End If
-        '  UTF-8 по умолчанию.
-        Return System.Text.Encoding.GetEncoding(If(Type, "UTF-8")).GetChars(t1)
+        '  UTF-8 по умолчанию, и для кодировки, которой нет.
+        Try
+            Return System.Text.Encoding.GetEncoding(If(Type, "UTF-8")).GetChars(t1)
+        Catch ex As ArgumentException
+            Return System.Text.Encoding.UTF8.GetChars(t1)
+        End Try
     End Function
 
     Public Function tiss(ByVal Page As String) As String

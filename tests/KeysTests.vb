@@ -105,7 +105,7 @@ Public Class KeysTests
     End Sub
 
     ''' <summary>A position found nowhere keeps today's cell: top 10 is under 11, the second row adds
-    ''' 11..49 to it, the third is over 50; 50, 0, empty and text count nowhere.</summary>
+    ''' 11..50 to it, the third is over 50; 0, empty and text count nowhere.</summary>
     <Fact>
     Public Sub PositionsBucketsOnTheBoundaries()
         Dim f = Open({"Ключ", "+/-", Today, "Wordstat"}, {"жираф", Nothing, 10, 1}, {"жираф", Nothing, 11, 1}, {"жираф", Nothing, 50, 1},
@@ -113,7 +113,7 @@ Public Class KeysTests
         Check(f, Sub()
             f.ToolStripButton4.PerformClick()
             Assert.Equal(4, f.DataGridView2.ColumnCount)
-            Assert.Equal({"1", "2", "1"}, Col(f.DataGridView4, 2))
+            Assert.Equal({"1", "3", "1"}, Col(f.DataGridView4, 2))
         End Sub)
     End Sub
 
@@ -167,6 +167,26 @@ Public Class KeysTests
             Assert.Equal("02.12.26", f.DataGridView4.Columns(2).HeaderText)
             f.ДатаСегодняToolStripMenuItem.PerformClick()
             Assert.Contains(Today, Dialogs.Last())
+        End Sub)
+    End Sub
+
+    ''' <summary>Job 16 on keys sorted last first: a cleared cell, a deleted and an inserted key are those the grid shows.</summary>
+    <Fact>
+    Public Sub EditsOfSortedKeysReachTheirRows()
+        Dim f = Open(Head, {"купить", 1, 2, 3, 4}, {"слоны", 5, 6, 7, 8}, {"кактусы", Nothing, Nothing, 9, 1})
+        Check(f, Sub()
+            Dim g = f.DataGridView2
+            g.Sort(g.Columns(0), ComponentModel.ListSortDirection.Descending)
+            g.CurrentCell = g(2, 0)
+            f.ЧистимЯчейкуToolStripMenuItem.PerformClick()
+            g.CurrentCell = g(2, 1)
+            Answer(DialogResult.Yes)
+            f.УдалитьСтрокуToolStripMenuItem.PerformClick()
+            g.CurrentCell = g(3, 1)
+            Answer("Арбуз")
+            f.ВставитьСтрокуToolStripMenuItem.PerformClick()
+            Assert.Equal({"слоны", "кактусы", "арбуз"}, Col(g, 0))
+            Assert.Equal({"слоны|5||7|8", "арбуз||||", "кактусы|||9|1"}, dtt.Rows.Cast(Of DataRow).Select(Function(x) String.Join("|", x.ItemArray)))
         End Sub)
     End Sub
 

@@ -4,13 +4,15 @@ Imports System.Text
 ''' <summary>Module1's page download and parsing rules.</summary>
 Public Class ParsingTests
     ''' <summary>A page in the given charset with the given header, served once on 127.0.0.1: the
-    ''' meta tag wins over the header, a commented-out one counts for nothing, UTF-8 is the default.</summary>
+    ''' meta tag wins over the header, a commented-out one counts for nothing, UTF-8 is the default,
+    ''' also for a charset that does not exist.</summary>
     <Theory>
     <InlineData("text/html; charset=utf-8", "<meta charset=""windows-1251"">", "windows-1251")>
     <InlineData("text/html; charset=windows-1251", "", "windows-1251")>
     <InlineData("text/html", "<meta http-equiv=""Content-Type"" content=""text/html; charset=koi8-r"">", "koi8-r")>
     <InlineData("text/html", "", "utf-8")>
     <InlineData("text/html; charset=windows-1251", "<!-- <meta charset=""koi8-r""> -->", "windows-1251")>
+    <InlineData("text/html", "<meta charset=""no-such-charset"">", "utf-8")>
     Public Sub DownloadPageContentChoosesCharset(type As String, head As String, charset As String)
         Dim free As New Sockets.TcpListener(IPAddress.Loopback, 0)
         free.Start()

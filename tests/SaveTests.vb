@@ -127,7 +127,7 @@ Public Class SaveTests
         End Try
         Assert.Contains("document.getElementById('login').value='my\'log';", out.ToString())
         Assert.Contains("document.getElementById('passwd').value='pa\\ss';", out.ToString())
-        Assert.Contains(".settings__main-ip", out.ToString())
+        Assert.Contains("document.querySelectorAll('.settings__main-ip > a')[1].click()", out.ToString())
     End Sub
 
     <Fact>

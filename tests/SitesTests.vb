@@ -1,5 +1,5 @@
 ''' <summary>The checks of the sites table against the stand-in's a-site.ru (ТИЦ 50, catalogue, DMOZ,
-''' Alexa 1 234 567, 45 days paid, 2 pages), b-site.ru (ТИЦ 20 under AGS, 100 days, 1 page) and
+''' Alexa 1 234 567, 45 days paid, 2 pages), b-site.ru (ТИЦ 20 under AGS, 100 days, 2 pages under www.) and
 ''' c-site.ru (ТИЦ 300, catalogue, Alexa 9 876, no whois, 1 page).</summary>
 Public Class SitesTests
     Private Function Sites() As Form1
@@ -36,6 +36,18 @@ Public Class SitesTests
             End Sub)
     End Sub
 
+    ''' <summary>The sites sorted by name, last first: each gets its own ТИЦ and change.</summary>
+    <Fact>
+    Public Sub TicOfSortedSites()
+        Dim f = Sites()
+        Check(f, Sub()
+                f.DataGridView1.Sort(f.DataGridView1.Columns(0), ComponentModel.ListSortDirection.Descending)
+                f.ТИЦToolStripMenuItem.PerformClick()
+                Assert.Equal({"300", "-40", "50"}, Col(f, 1))
+                Assert.Equal({"200", "", "-10"}, Col(f, 2))
+            End Sub)
+    End Sub
+
     <Fact>
     Public Sub DmozOfAllSites()
         Dim f = Sites()
@@ -52,8 +64,8 @@ Public Class SitesTests
         Dim f = Sites()
         Check(f, Sub()
                 f.ПарситьВИндексеЯндексаToolStripMenuItem.PerformClick()
-                Assert.Equal({"2", "1", "1"}, Col(f, 5))
-                Assert.Equal({"-3", "1", "0"}, Col(f, 6))
+                Assert.Equal({"2", "2", "1"}, Col(f, 5))
+                Assert.Equal({"-3", "2", "0"}, Col(f, 6))
                 Assert.Equal({Color.Red, Color.Green, Color.Black}, {0, 1, 2}.Select(Function(r) Fore(f, 6, r)).ToArray())
                 Assert.Equal(Today, CDate(Cell(f, 12, 2)))
             End Sub)

@@ -20,4 +20,22 @@ Public Class StartTests
                 Assert.Equal("Ошибка данных для Яндекс.XML. Измените настройки", f.StatusLabel2.Text)
             End Sub)
     End Sub
+
+    ''' <summary>No seo.xlsx, then a site with no workbook of keys: each is reported and the program goes on.</summary>
+    <Fact>
+    Public Sub MissingWorkbooksAreReported()
+        Dim n = Dialogs.Count
+        Dim f = Start(Nothing)
+        Check(f, Sub()
+                Assert.Equal(0, f.DataGridView1.RowCount)
+                Assert.Contains("213" & vbTab & "Москва", f.ListBox2.Items.Cast(Of String))
+            End Sub)
+        f = Start({"no-book.ru", 0, 0, Nothing, Nothing, 0, 0, 0, 0, 0, 0, 0, Nothing, 213})
+        Check(f, Sub()
+                f.DataGridView1.CurrentCell = f.DataGridView1(0, 0)
+                f.ОткрытьКлючиToolStripMenuItem.PerformClick()
+                Assert.Equal(0, f.DataGridView2.RowCount)
+            End Sub)
+        Assert.Equal(2, Dialogs.Skip(n).Count(Function(d) d.Contains("Не знаю такой версии Excel")))
+    End Sub
 End Class

@@ -30,8 +30,9 @@ Public Module Ui
         t.Start()
         ready.WaitOne()
         host = made
-        ' Forms left open by a failed test would keep the loop, and the run, from ending.
-        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() host.Invoke(New MethodInvoker(AddressOf Application.ExitThread))
+        ' Forms left open by a failed test would keep the loop, and the run, from ending; a loop that
+        ' a failed start has left stuck is not waited for past 5 s.
+        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() host.BeginInvoke(New MethodInvoker(AddressOf Application.ExitThread)).AsyncWaitHandle.WaitOne(5000)
     End Sub
 
     Public Sub Run(ByVal work As Action)
@@ -77,11 +78,11 @@ Public Module Ui
         Next
     End Sub
 
-    ''' <summary>Creates Form1 and loads it as the program does, on the tests' own seo.xlsx.</summary>
+    ''' <summary>Creates Form1 and loads it as the program does, on the tests' own seo.xlsx (none for Nothing).</summary>
     Public Function Start(ParamArray sites As Object()()) As Form1
         Dim head As Object() = {"Сайт", "ТИЦ", "ТИЦ +/-", "Яндекс.Каталог", "DMOZ", "В индексе", "Индекс +/-",
                                 "Резерв 1", "Резерв 2", "Alexa", "Alexa +/-", "До окончания домена", "Дата проверки", "Регион"}
-        Book(Path.Combine(DataFolder, "seo.xlsx"), "Лист1", {head}.Concat(sites).ToArray())
+        If sites Is Nothing Then File.Delete(Path.Combine(DataFolder, "seo.xlsx")) Else Book(Path.Combine(DataFolder, "seo.xlsx"), "Лист1", {head}.Concat(sites).ToArray())
         File.Copy(Path.Combine(ProgramFolder, "..", "..", "..", "monitor-sait", "geo.c2n"), Path.Combine(DataFolder, "geo.c2n"), True)
         Return Run(Function()
                        Dim f As New Form1

@@ -175,9 +175,11 @@ Module WebStub
         Dim terms = text.Split("|"c).Select(Function(t) t.Trim()).ToList()
         Dim found As List(Of XElement)
         If terms.All(Function(t) t.StartsWith("url:", StringComparison.OrdinalIgnoreCase)) Then
-            ' url:host terms: the site's pages, with or without www.
-            Dim sites = terms.Select(Function(t) Bare(t.Substring(4))).ToList()
-            found = pages.Where(Function(p) sites.Contains(Bare(p.@url))).ToList()
+            ' url: terms: the page at that address, or with /* every page under it (www. only where given).
+            Dim urls = terms.Select(Function(t) t.Substring(4).ToLowerInvariant()).ToList()
+            Dim addr = Function(p As XElement) Regex.Replace(p.@url.ToLowerInvariant(), "^\w+://", "")
+            found = pages.Where(Function(p) urls.Any(Function(u) If(u.EndsWith("/*"), addr(p).StartsWith(u.TrimEnd("*"c)),
+                                                                   addr(p).TrimEnd("/"c) = u.TrimEnd("/"c)))).ToList()
         Else
             ' Words: pages ranked by how often the query's words occur in title and text.
             Dim words = Regex.Matches(text.ToLowerInvariant(), "\w+").Cast(Of Match).Select(Function(w) w.Value).ToList()
