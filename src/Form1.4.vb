@@ -190,8 +190,8 @@ Partial Public Class Form1
             ' error, and the Catch then shows the failure text.
             dtt.Columns.Add(SDate, Type.GetType("System.String")).SetOrdinal(2)
             DataGridView2.DataSource = Nothing : DataGridView2.DataSource = dtt : KeyColumns(DataGridView2)
-            ' The grid appends the generated column at the end, so it is moved to display position
-            ' 2 by hand.
+            ' The new binding generates the columns in table order, so the column already stands at
+            ' display position 2; this keeps it there.
             DataGridView2.Columns(SDate).DisplayIndex = 2
             DataGridView2.Columns(2).Width = 65
 

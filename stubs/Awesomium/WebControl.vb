@@ -5,14 +5,11 @@
 Namespace Awesomium.Core
 
     Public Enum DocumentReadyState
-        Ready
         Loaded
     End Enum
 
     Public Enum EventHandling
-        [Default]
         Modal
-        Cancel
     End Enum
 
     Public Class DocumentReadyEventArgs

@@ -8,13 +8,10 @@ End Enum
 
 Public Enum XlSearchDirection
     xlNext = 1
-    xlPrevious = 2
 End Enum
 
 Public Enum XlSaveAsAccessMode
-    xlExclusive = 3
     xlNoChange = 1
-    xlShared = 2
 End Enum
 
 Public Class Application
