@@ -279,16 +279,15 @@ Partial Public Class Form1
 
     Sub Alexa_Click()
         ' The previous rank is kept before the cell is overwritten, so the change can be computed.
-        Dim temp As Object = DataGridView1(9, StrokaAll).Value
+        Dim oldrank As Object = DataGridView1(9, StrokaAll).Value
         DataGridView1.CurrentCell = DataGridView1.Rows(StrokaAll).Cells(0)
         alexa = "http://www.alexa.com/siteinfo/" + DataGridView1(0, StrokaAll).Value
         Dim result As String = DownloadPageContent(alexa, Nothing)
         result = RemoveHtmlComments(result)
         Dim doc As New HtmlAgilityPack.HtmlDocument()
         doc.LoadHtml(result)
-        Dim ary As String = ", "
         Dim tdNodes As HtmlNodeCollection = doc.DocumentNode.SelectNodes("//*[@id=" + Chr(34) + "traffic-rank-content" + Chr(34) + "]/div/span[2]/div[1]/span/span/div/strong")
-        Dim tdValues As String = String.Join(ary, tdNodes.Select(Function(td) td.InnerText))
+        Dim tdValues As String = String.Join(", ", tdNodes.Select(Function(td) td.InnerText))
         ' Thousands separators and spaces are stripped so that CDbl can parse the number.
         tdValues = tdValues.Replace(",", "")
         tdValues = tdValues.Replace(" ", "")
@@ -298,7 +297,7 @@ Partial Public Class Form1
             ' This groups digits with spaces, so 1234567 becomes "1 234 567".
             Dim strVal2 As String = strVal.ToString("#,#", System.Globalization.CultureInfo.InvariantCulture).Replace(",", " ")
             DataGridView1(9, StrokaAll).Value = strVal2
-            DataGridView1(10, StrokaAll).Value = strVal2 - temp
+            DataGridView1(10, StrokaAll).Value = strVal2 - oldrank
             ' A larger rank number is a worse rank, so a positive change is red and a negative one
             ' is green.
             Select Case DataGridView1(10, StrokaAll).Value
@@ -320,7 +319,7 @@ Partial Public Class Form1
         Dim ss As String = DataGridView1(0, StrokaAll).Value
 
         Dim linkindex As String
-        Dim rr As Integer
+        Dim oldindex As Integer
         DataGridView1.CurrentCell = DataGridView1.Rows(StrokaAll).Cells(0)
         ' The query matches both the www and bare forms of the domain, with and without a trailing
         ' path.
@@ -334,11 +333,11 @@ Partial Public Class Form1
             ' The old count is read before the cell is overwritten.
             Select Case DataGridView1(5, StrokaAll).Value
                 Case Is >= 0
-                    rr = dt.DefaultView(StrokaAll).Row.Item(5)
+                    oldindex = dt.DefaultView(StrokaAll).Row.Item(5)
                     DataGridView1(5, StrokaAll).Value = result(0)
                 Case Else
                     DataGridView1(5, StrokaAll).Value = 0
-                    rr = 0
+                    oldindex = 0
             End Select
 
         Catch ex As Exception
@@ -346,7 +345,7 @@ Partial Public Class Form1
         '**** вычисляем ииндекс
 
         Try
-            DataGridView1(6, StrokaAll).Value = (DataGridView1(5, StrokaAll).Value - rr)
+            DataGridView1(6, StrokaAll).Value = (DataGridView1(5, StrokaAll).Value - oldindex)
             Select Case DataGridView1(6, StrokaAll).Value
                 Case Is > 0
                     DataGridView1(6, StrokaAll).Style.ForeColor = Color.Green
@@ -383,16 +382,16 @@ Partial Public Class Form1
             MsgBox(StatusLabel2.Text)
         End Try
         barkod = RemoveHtmlComments(DownloadPageContent(urltis, Nothing))
-        Dim rrr As Integer
+        Dim oldtis As Integer
         Try
             ' The previous value is taken from the table. An empty value makes the grid show 0 and
-            ' leaves rrr at 0.
+            ' leaves oldtis at 0.
             Select Case dt.DefaultView(StrokaAll).Row.Item(1)
                 Case Is >= 0
-                    rrr = dt.DefaultView(StrokaAll).Row.Item(1)
+                    oldtis = dt.DefaultView(StrokaAll).Row.Item(1)
                 Case Is = DBNull.Value
                     DataGridView1(1, StrokaAll).Value = 0
-                    rrr = dt.DefaultView(StrokaAll).Row.Item(1)
+                    oldtis = dt.DefaultView(StrokaAll).Row.Item(1)
             End Select
         Catch ex As Exception
         End Try
@@ -401,7 +400,7 @@ Partial Public Class Form1
         tis = tiss(barkod)
         dt.DefaultView(StrokaAll).Row.Item(1) = tis
         ' This is the change since the last run. A zero change is blanked after colouring.
-        dt.DefaultView(StrokaAll).Row.Item(2) = tis - rrr
+        dt.DefaultView(StrokaAll).Row.Item(2) = tis - oldtis
         Select Case DataGridView1(2, StrokaAll).Value
             Case Is < 0
                 DataGridView1(2, StrokaAll).Style.ForeColor = Color.Red
@@ -442,7 +441,7 @@ Partial Public Class Form1
         Process.Start("https://xml.yandex.ru/settings/")
     End Sub
 
-    Public Function AcceptAllCertifications(ByVal sender As Object, ByVal certification As System.Security.Cryptography.X509Certificates.X509Certificate, ByVal chain As System.Security.Cryptography.X509Certificates.X509Chain, ByVal sslPolicyErrors As System.Net.Security.SslPolicyErrors) As Boolean
+    Public Function AcceptValidCertifications(ByVal sender As Object, ByVal certification As System.Security.Cryptography.X509Certificates.X509Certificate, ByVal chain As System.Security.Cryptography.X509Certificates.X509Chain, ByVal sslPolicyErrors As System.Net.Security.SslPolicyErrors) As Boolean
         ' This returns True only when certificate validation reported no errors.
         Return sslPolicyErrors = System.Net.Security.SslPolicyErrors.None
     End Function

@@ -111,7 +111,7 @@ Partial Public Class Form1
             If Not iPass < Pass.Length Then iPass = 0
 
             'Подсчет суммы
-            oByte(i) = B(Pass.Chars(iPass), _
+            oByte(i) = ShiftByte(Pass.Chars(iPass), _
                          BinaryData(i), _
                          Crypt)
 
@@ -124,7 +124,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Function B(ByVal S As Char, _
+    Function ShiftByte(ByVal S As Char, _
                ByVal Inp As Byte, _
                Crypt As Boolean) As Byte
 

@@ -19,7 +19,7 @@ Partial Public Class Form1
     Dim urltis As String
     Dim dmoz As String
     Dim dmozcod As String
-    Dim alexaсod As String
+    Dim alexacod As String
     Dim alexaraznitsa As String
     Dim alexarez As String
     Dim domenurl As String

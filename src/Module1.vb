@@ -24,7 +24,7 @@ Module Module1
     End Function
 
     '  Проверка сертификата сервера
-    Public Function AcceptAllCertifications(sender As Object, certification As X509Certificate, chain As X509Chain, sslPolicyErrors As SslPolicyErrors) As Boolean
+    Public Function AcceptValidCertifications(sender As Object, certification As X509Certificate, chain As X509Chain, sslPolicyErrors As SslPolicyErrors) As Boolean
         ' Returns True only when there are no SSL policy errors, so certificates are still checked
         ' as usual.
         Return sslPolicyErrors = SslPolicyErrors.None
@@ -38,13 +38,13 @@ Module Module1
     '  Если и там не найдем, будем считать UTF8
     Public Function DownloadPageContent(Url As String, Optional PageEncoding As System.Text.Encoding = Nothing) As String
         '  Скачиваем страницу
-        ServicePointManager.ServerCertificateValidationCallback = AddressOf AcceptAllCertifications
-        Dim t1() As Byte
+        ServicePointManager.ServerCertificateValidationCallback = AddressOf AcceptValidCertifications
+        Dim PageBytes() As Byte
         Dim Type As String
         Using Client As New WebClient
             Try
                 Client.Headers.Add(HttpRequestHeader.UserAgent, "Mozilla/5.0 (Windows NT 6.1; WOW64) AppleWebKit/537.31 (KHTML, like Gecko) Chrome/26.2.9999.797 Safari/537.31")
-                t1 = Client.DownloadData(Url)
+                PageBytes = Client.DownloadData(Url)
                 Type = Client.ResponseHeaders(HttpResponseHeader.ContentType)
             Catch ex As WebException
                 '  Сервер может ответить ошибкой,
@@ -57,19 +57,19 @@ Module Module1
                     Using MStr = responce.GetResponseStream()
                         Using Reder As New MemoryStream
                             MStr.CopyTo(Reder)
-                            t1 = Reder.ToArray()
+                            PageBytes = Reder.ToArray()
                         End Using
                     End Using
                 End Using
             End Try
         End Using
         '  Если кодировка указана, используем её и выходим.
-        If PageEncoding IsNot Nothing Then Return PageEncoding.GetChars(t1)
+        If PageEncoding IsNot Nothing Then Return PageEncoding.GetChars(PageBytes)
         '  Поищем по метатегам
-        Dim t2 As String = RemoveHtmlComments(System.Text.Encoding.ASCII.GetChars(t1))
+        Dim AsciiPage As String = RemoveHtmlComments(System.Text.Encoding.ASCII.GetChars(PageBytes))
         ' Matches http-equiv tags too: content="text/html; charset=windows-1251" gives
         ' "windows-1251".
-        Dim r As Match = System.Text.RegularExpressions.Regex.Match(t2, "<meta\s+[^>]*?charset\s*=\s*[""']?([-\w]+)",
+        Dim r As Match = System.Text.RegularExpressions.Regex.Match(AsciiPage, "<meta\s+[^>]*?charset\s*=\s*[""']?([-\w]+)",
             RegexOptions.IgnoreCase Or RegexOptions.Singleline)
         If r.Success Then
             Type = r.Groups(1).Value
@@ -87,9 +87,9 @@ Module Module1
         End If
         '  UTF-8 по умолчанию, и для кодировки, которой нет.
         Try
-            Return System.Text.Encoding.GetEncoding(If(Type, "UTF-8")).GetChars(t1)
+            Return System.Text.Encoding.GetEncoding(If(Type, "UTF-8")).GetChars(PageBytes)
         Catch ex As ArgumentException
-            Return System.Text.Encoding.UTF8.GetChars(t1)
+            Return System.Text.Encoding.UTF8.GetChars(PageBytes)
         End Try
     End Function
 
