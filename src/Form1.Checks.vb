@@ -121,7 +121,6 @@ Partial Public Class Form1
             ' ends the whole loop.
             Dim xDocs As XDocument = XDocument.Load(xmllink)
             Dim domain As IEnumerable(Of String) = From xx In xDocs.Root.Descendants(XName.Get("domain", "")) Select xx.Value
-            Dim text As String = ""
             Dim score As Integer = 0
             For Each item As String In domain
                 score = score + 1
@@ -206,7 +205,6 @@ Partial Public Class Form1
         TextBox2.Text = saitvsearch
         Dim xDocs As XDocument = XDocument.Load(saitvsearch)
         Dim domain As IEnumerable(Of String) = From xx In xDocs.Root.Descendants(XName.Get("domain", "")) Select xx.Value
-        Dim text As String = ""
         Dim score As Integer = 0
         For Each item As String In domain
             score = score + 1
@@ -217,10 +215,8 @@ Partial Public Class Form1
         Next
 
         Dim urls As IEnumerable(Of String) = From xx In xDocs.Root.Descendants(XName.Get("url", "")) Select xx.Value
-        text = ""
         score = 0
         For Each item As String In urls
-            text = text + item + vbCrLf
             ' Rows are created only here. The title loop below fills the same rows by index, so it
             ' relies on there being no more titles than urls.
             DataGridView3.Rows.Add()
@@ -229,10 +225,8 @@ Partial Public Class Form1
         Next
 
         Dim title As IEnumerable(Of String) = From xx In xDocs.Root.Descendants(XName.Get("title", "")) Select xx.Value
-        Dim text2 As String = ""
         Dim score2 As Integer = 0
         For Each item As String In title
-            text2 = text2 + item + vbCrLf
             DataGridView3(1, score2).Value = item
             ' This is the title length in characters.
             DataGridView3(2, score2).Value = Len(item)
@@ -293,11 +287,11 @@ Partial Public Class Form1
         tdValues = tdValues.Replace(" ", "")
 
         Try
-            Dim strVal As Double = CDbl(tdValues)
+            Dim rank As Double = CDbl(tdValues)
             ' This groups digits with spaces, so 1234567 becomes "1 234 567".
-            Dim strVal2 As String = strVal.ToString("#,#", System.Globalization.CultureInfo.InvariantCulture).Replace(",", " ")
-            DataGridView1(9, StrokaAll).Value = strVal2
-            DataGridView1(10, StrokaAll).Value = strVal2 - oldrank
+            Dim ranktext As String = rank.ToString("#,#", System.Globalization.CultureInfo.InvariantCulture).Replace(",", " ")
+            DataGridView1(9, StrokaAll).Value = ranktext
+            DataGridView1(10, StrokaAll).Value = ranktext - oldrank
             ' A larger rank number is a worse rank, so a positive change is red and a negative one
             ' is green.
             Select Case DataGridView1(10, StrokaAll).Value

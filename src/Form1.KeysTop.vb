@@ -6,7 +6,6 @@ Partial Public Class Form1
     Private Sub SaveKey(ByVal iPath As String, iShtName As String) 'ключевые слова
         StatusLabel1.Text = "Начали сохранять ключи и TOP таблицу ..."
         StatusLabel1.ForeColor = Color.Blue
-        StatusLabel1.ForeColor = Color.Blue
         Dim ds = New DataSet()
         ds.Tables.Add()
         Dim dt As DataTable
@@ -56,7 +55,7 @@ Partial Public Class Form1
             ' The array upper bounds are rows+1 and cols, so Resize covers the header plus every
             ' data row. With 3 rows and 4 columns it writes A1:D4, and the unused extra slots are
             ' never written.
-            .Range("A1").Resize((UBound(arr, 1)), (UBound(arr, 2))).Value2 = arr
+            .Range("A1").Resize(UBound(arr, 1), UBound(arr, 2)).Value2 = arr
             .UsedRange.Columns.HorizontalAlignment = Excel.XlHAlign.xlHAlignCenter
             .Columns(1).HorizontalAlignment = Excel.XlHAlign.xlHAlignLeft
             .UsedRange.Rows.RowHeight = 16
@@ -64,12 +63,11 @@ Partial Public Class Form1
             .Rows(1).Font.Bold = True
             .UsedRange.Columns.AutoFit
             .Rows(1).VerticalAlignment = Excel.XlHAlign.xlHAlignCenter
-            Dim i As Integer = a
             ' The column count left in a after the copy loops marks the last written column.
             ' Everything right of the Wordstat header, up to that column, is deleted from the
             ' sheet.
             Dim iCol As Integer = .Columns.Find("Wordstat").Column
-            If i > iCol Then .Range(.Columns(iCol + 1), .Columns(i)).EntireColumn.Delete()
+            If a > iCol Then .Range(.Columns(iCol + 1), .Columns(a)).EntireColumn.Delete()
         End With
         ' Close(True) writes the changes back into the workbook at iPath.
         xlWB.Close(True)
@@ -127,7 +125,7 @@ Partial Public Class Form1
         xlSht = xlWB.Worksheets(ListTop)
         With xlSht
             .Cells.Clear()
-            .Range("A1").Resize((UBound(arr2, 1)), (UBound(arr2, 2))).Value2 = arr2
+            .Range("A1").Resize(UBound(arr2, 1), UBound(arr2, 2)).Value2 = arr2
             .UsedRange.Columns.HorizontalAlignment = Excel.XlHAlign.xlHAlignCenter
             .Columns(1).HorizontalAlignment = Excel.XlHAlign.xlHAlignLeft
             .UsedRange.Rows.RowHeight = 16
@@ -166,7 +164,7 @@ Partial Public Class Form1
         xlWB = xlApp.Workbooks.Add
         xlSht = xlWB.Sheets(1)
         With xlSht
-            .Range("A1").Resize((UBound(arr, 1)), (UBound(arr, 2))).Value2 = arr
+            .Range("A1").Resize(UBound(arr, 1), UBound(arr, 2)).Value2 = arr
         End With
         xlWB.SaveAs(iPath)
         xlWB.Close(True)
@@ -181,18 +179,14 @@ Partial Public Class Form1
     Private Sub TextBox5_TextChanged(sender As Object, e As EventArgs) Handles TextBox5.TextChanged
         ' Case-insensitive substring match through Like. Any *, ? or # typed into TextBox5 acts as a
         ' pattern character; a [ is taken as itself.
-        Dim items = ListBox2.Items
-        ' Every item gets the same sort key, so matches stay in ListBox2 order.
-        Dim l = items _
-            .Cast(Of Object) _
-            .Select(Function(It) CStr(It)) _
-            .Where(Function(It) It.ToLower Like "*" & TextBox5.Text.ToLower.Replace("[", "[[]") & "*") _
-            .OrderBy(Function(It) items)
+        Dim found = ListBox2.Items _
+            .Cast(Of String) _
+            .Where(Function(It) It.ToLower Like "*" & TextBox5.Text.ToLower.Replace("[", "[[]") & "*")
 
         ListBox3.Items.Clear()
 
-        For Each it2 In l.Select(Function(It) It)
-            ListBox3.Items.Add(it2)
+        For Each line In found
+            ListBox3.Items.Add(line)
         Next
     End Sub
     Private Sub СобираемTOPТаблицуToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles СобираемTOPТаблицуToolStripMenuItem.Click

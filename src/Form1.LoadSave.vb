@@ -290,8 +290,6 @@ Partial Public Class Form1
         DataGridView1.DataSource = Nothing
         DataGridView2.DataSource = Nothing
 
-        Dim myCommand As OleDbCommand = Nothing
-        Dim adapter As OleDbDataAdapter = New OleDbDataAdapter(myCommand)
         dt.Reset()
         ' Errors from resetting dtt and dtop are ignored so the form still closes.
         Try
@@ -376,10 +374,9 @@ Partial Public Class Form1
         Dim ColLeft As Integer = j
         ' Find returns Nothing when no cell holds "Регион", so the sheet must contain that header
         ' for .Column to succeed.
-        Dim ColRight As Integer = CInt(xlSht.Columns.Find("Регион", Type.Missing, Type.Missing, _
+        Dim ColRight As Integer = xlSht.Columns.Find("Регион", Type.Missing, Type.Missing, _
                               Type.Missing, Type.Missing, Excel.XlSearchDirection.xlNext, _
                               Type.Missing, Type.Missing).Column
-                                       )
 
         ' Columns after "Регион" up to the last written one are deleted. When "Регион" is already
         ' the last column, nothing is removed.

@@ -65,7 +65,6 @@ Partial Public Class Form1
 
             .Columns(0).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
             .ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
         End With
 
@@ -119,7 +118,6 @@ Partial Public Class Form1
             .Columns(2).Width = 65
 
             .Columns(0).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
             .ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
 
@@ -177,13 +175,12 @@ Partial Public Class Form1
 
     Private Sub ВставитьСтолбецToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ВставитьСтолбецToolStripMenuItem.Click
         Try
-            Dim data As String = DateString
-            Dim s() As String = Split(data, "-")
+            Dim s() As String = Split(DateString, "-")
 
             ' DateString is MM-dd-yyyy. Swapping the parts gives dd.MM and then the year minus
             ' 2000. CDbl drops leading zeros, so for a year below 2010 the year part has one
             ' digit.
-            Dim SDate As String = (CStr(s(1)) + "." + CStr(s(0)) + "." + CStr(CDbl(s(2)) - 2000))
+            Dim SDate As String = s(1) + "." + s(0) + "." + CStr(CDbl(s(2)) - 2000)
 
             ' The column is inserted at ordinal 2 in both the key table and the TOP table so that
             ' they keep the same layout. Adding it twice on the same day throws a duplicate-name
@@ -399,10 +396,9 @@ Partial Public Class Form1
     End Sub
 
     Private Sub ДатаСегодняToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ДатаСегодняToolStripMenuItem.Click
-        Dim data As String = DateString
-        Dim s() As String = Split(data, "-")
+        Dim s() As String = Split(DateString, "-")
 
-        Dim SDate As String = (CStr(s(1)) + "." + CStr(s(0)) + "." + CStr(CDbl(s(2)) - 2000))
+        Dim SDate As String = s(1) + "." + s(0) + "." + CStr(CDbl(s(2)) - 2000)
         MsgBox(SDate)
 
     End Sub
@@ -424,13 +420,9 @@ Partial Public Class Form1
         For StrokaAll = 0 To DataGridView3.RowCount - 2
             Dim dom As DataGridViewCell
             Dim name As String
-            Dim namedom As String
             dom = DataGridView3.Item(0, StrokaAll)
             name = dom.Value
-            namedom = GetDomen(name)
-            dom.Value = name
-
-            name = namedom
+            name = GetDomen(name)
 
             urltis = "http://bar-navig.yandex.ru/u?ver=2&url=http://www." & name & "&show=1"
             barkod = RemoveHtmlComments(DownloadPageContent(urltis, Nothing))
@@ -542,7 +534,6 @@ Partial Public Class Form1
     End Sub
 
     Private Sub ToolStripButton1_Click(sender As Object, e As EventArgs) Handles ToolStripButton1.Click
-        Dim ua As String
         Try
             Dim i As Integer
             Select Case TabControl1.SelectedIndex
@@ -577,7 +568,7 @@ Partial Public Class Form1
         ' enabled by default.
         ServicePointManager.SecurityProtocol = _
       SecurityProtocolType.Tls Or SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls12
-        WebControl1.Source = (New System.Uri("https://xml.yandex.ru/settings/"))
+        WebControl1.Source = New System.Uri("https://xml.yandex.ru/settings/")
 
     End Sub
 

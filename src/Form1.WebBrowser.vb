@@ -48,8 +48,8 @@ Partial Public Class Form1
         ' проверяем загрузился ли документ 
         documentCompleted = True
         For Each el As HtmlElement In WebBrowser1.Document.GetElementsByTagName("div")
-            If ((el.GetAttribute("className")) = "popup__content popup__content_theme_ffffff popup__content_autoclosable_yes popup__content_adaptive_yes popup__content_animate_yes") Then
-                If ((el.InnerHtml) = "Настройки сохранены.<br>Изменения вступят в силу через 1-2 минуты") Then
+            If el.GetAttribute("className") = "popup__content popup__content_theme_ffffff popup__content_autoclosable_yes popup__content_adaptive_yes popup__content_animate_yes" Then
+                If el.InnerHtml = "Настройки сохранены.<br>Изменения вступят в силу через 1-2 минуты" Then
                     StatusLabel1.Text = "Ваш IP в Яндекс.XML сохранен. Изменения вступят в силу через 1-2 минуты"
                     StatusLabel1.ForeColor = Color.Blue
                     StatusLabel2.Text = ""
@@ -67,8 +67,8 @@ Partial Public Class Form1
             End While
             For Each el As HtmlElement In WebBrowser1.Document.GetElementsByTagName("span")
                 ' Clicks every matching span in document order, not just the first one.
-                If ((el.GetAttribute("className")) = "link__inner") Then el.InvokeMember("click")
-                If ((el.GetAttribute("className")) = "button__text") Then el.InvokeMember("click")
+                If el.GetAttribute("className") = "link__inner" Then el.InvokeMember("click")
+                If el.GetAttribute("className") = "button__text" Then el.InvokeMember("click")
                 sikl = 1
             Next
             ' Clearing the flag and stopping the timer makes the clicks happen once per menu

@@ -176,13 +176,11 @@ Module Module1
     End Function
     ' Парсим домен из ссылки
     Public Function GetDomen(ByRef _url As String) As String
-        Dim _res As String
         Dim _domen As Text.RegularExpressions.Regex = New Text.RegularExpressions.Regex("(https://)?(www.)?([A-Z0-9\-a-z]+\.){1,}([A-Za-z]{2,})")
         Dim _match As Text.RegularExpressions.Match = _domen.Match(_url)
 
         ' An empty string is returned when nothing matches.
-        _res = _match.Groups(0).Value
-        Return _res
+        Return _match.Groups(0).Value
     End Function
     ' Мнимое удаление ошибки
     Public Function errorValid(ByVal html As String) As String
