@@ -280,7 +280,7 @@ Partial Public Class Form1
         result = RemoveHtmlComments(result)
         Dim doc As New HtmlAgilityPack.HtmlDocument()
         doc.LoadHtml(result)
-        Dim tdNodes As HtmlNodeCollection = doc.DocumentNode.SelectNodes("//*[@id=" + Chr(34) + "traffic-rank-content" + Chr(34) + "]/div/span[2]/div[1]/span/span/div/strong")
+        Dim tdNodes As HtmlNodeCollection = doc.DocumentNode.SelectNodes("//*[@id=" + ControlChars.Quote + "traffic-rank-content" + ControlChars.Quote + "]/div/span[2]/div[1]/span/span/div/strong")
         Dim tdValues As String = String.Join(", ", tdNodes.Select(Function(td) td.InnerText))
         ' Thousands separators and spaces are stripped so that CDbl can parse the number.
         tdValues = tdValues.Replace(",", "")

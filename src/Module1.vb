@@ -187,9 +187,9 @@ Module Module1
         Try
             Dim toReplace As Dictionary(Of String, String) =
             New Dictionary(Of String, String)()
-            toReplace.Add(ChrW(13) & ChrW(10), "")
-            toReplace.Add(ChrW(10), "")
-            toReplace.Add(ChrW(13), "")
+            toReplace.Add(vbCrLf, "")
+            toReplace.Add(vbLf, "")
+            toReplace.Add(vbCr, "")
 
         Catch ex As Exception
             Return Nothing
