@@ -29,7 +29,7 @@ Public Class KeysTests
         Return g.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) Convert.ToString(r.Cells(c).Value)).ToArray()
     End Function
 
-    ''' <summary>Job 3: the keys and the TOP table, tab 1, the key count, the site's region, the change colours.</summary>
+    ''' <summary>The keys and the TOP table, tab 1, the key count, the site's region, the change colours.</summary>
     <Fact>
     Public Sub DoubleClickOpensKeysAndTop()
         Dim f = Open(Head, {"купить слона", 3, 4, 7, 100}, {"слоны", -2, 9, 7, 50})
@@ -45,7 +45,7 @@ Public Class KeysTests
         End Sub)
     End Sub
 
-    ''' <summary>Job 4: the key's Yandex.XML request with the key, the escaped phrase, the region and the tail.</summary>
+    ''' <summary>The key's Yandex.XML request with the key, the escaped phrase, the region and the tail.</summary>
     <Fact>
     Public Sub ClickOnKeyShowsItsRequest()
         Dim f = Open(Head, {"купить", 1, 1, 1, 1}, {"купить слона", 1, 1, 1, 1})
@@ -55,7 +55,7 @@ Public Class KeysTests
         End Sub)
     End Sub
 
-    ''' <summary>Job 12: a-site.ru is 2nd for these phrases; the change is previous - today (zero and unknown blank).</summary>
+    ''' <summary>Positions: a-site.ru is 2nd for these phrases; the change is previous - today (zero and unknown blank).</summary>
     <Fact>
     Public Sub PositionsOfAllKeys()
         Dim f = Open({"Ключ", "+/-", "01.12.26", "Wordstat"}, {"купить слона", Nothing, 5, 1}, {"купить", Nothing, 1, 1},
@@ -73,7 +73,7 @@ Public Class KeysTests
         End Sub)
     End Sub
 
-    ''' <summary>Jobs 13 and 14: the results of one key, its position, then ТИЦ and catalogue (AGS = -40).</summary>
+    ''' <summary>The TOP of one key, its position, then the competitors' ТИЦ and catalogue (AGS = -40).</summary>
     <Fact>
     Public Sub TopOfOneKeyThenTicOfCompetitors()
         Dim f = Open(Head, {"купить", Nothing, Nothing, 1, 1}, {"купить слона", Nothing, Nothing, 5, 1})
@@ -93,7 +93,7 @@ Public Class KeysTests
         End Sub)
     End Sub
 
-    ''' <summary>Job 15 on the boundaries: top 10 is 1..10, top 50 is 1..50, beyond over 50; 0, empty, text nowhere.</summary>
+    ''' <summary>The TOP table rebuilt, on the boundaries: top 10 is 1..10, top 50 is 1..50, beyond over 50; 0, empty, text nowhere.</summary>
     <Fact>
     Public Sub TopTableRebuiltFromPositions()
         Dim f = Open(Head, {"а", Nothing, 10, 51, 1}, {"б", Nothing, 11, 50, 1}, {"в", Nothing, 0, "x", 1}, {"г", Nothing, Nothing, 3, 1})
@@ -117,7 +117,7 @@ Public Class KeysTests
         End Sub)
     End Sub
 
-    ''' <summary>Job 16: clear a cell, delete and insert a key, insert and delete today's column, the date.
+    ''' <summary>Edits of the keys table: clear a cell, delete and insert a key, insert and delete today's column, the date.
     ''' Each row edit starts with its cell being edited and ends on another row, as clicks do.</summary>
     <Fact>
     Public Sub EditKeysTable()
@@ -170,7 +170,7 @@ Public Class KeysTests
         End Sub)
     End Sub
 
-    ''' <summary>Job 16 on keys sorted last first: a cleared cell, a deleted and an inserted key are those the grid shows.</summary>
+    ''' <summary>Edits of keys sorted last first: a cleared cell, a deleted and an inserted key are those the grid shows.</summary>
     <Fact>
     Public Sub EditsOfSortedKeysReachTheirRows()
         Dim f = Open(Head, {"купить", 1, 2, 3, 4}, {"слоны", 5, 6, 7, 8}, {"кактусы", Nothing, Nothing, 9, 1})
